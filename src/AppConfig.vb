@@ -107,7 +107,7 @@ Public Class AppConfig
             RFID_SearchMode = RFID_SearchMode_Default
             RFID_Session = RFID_Session_Default
             RFID_ROSpecTriggerDuration = RFID_ROSpecTriggerDuration_Default
-            Time_Reset_Count = RFID_Session_Default
+            Time_Reset_Count = Time_Reset_Count_Default
             Tags_Read_Count = 0 ' set to 0'
             Previous_Time_Interval = Previous_Time_Interval_Default
             Msg_Warning_Interval = 5 'warnings disapear after 5 seconds'

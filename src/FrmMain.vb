@@ -158,6 +158,8 @@ Public Class FrmMain
 
     MyBase.OnFormClosing(e)
 
+    SaveWindowState()
+
     CoreCltr_Shutdown()
 
     mTagMgr = Nothing
@@ -250,9 +252,9 @@ Public Class FrmMain
             If bk_max_tags > App.Configuration.Max_Tags_On_Screen Then
 
                 ' Rows are newest first, so removing at the new limit index trims the oldest rows
-                ' until the grid holds exactly the new limit. For example, going from 50 to 20
+                ' until the grid holds no more than the new limit. For example, going from 50 to 20
                 ' removes index 20 thirty times.
-                Do While dgvTagItems.Rows.Count <> App.Configuration.Max_Tags_On_Screen
+                Do While dgvTagItems.Rows.Count > App.Configuration.Max_Tags_On_Screen
 
                     dgvTagItems.Rows.RemoveAt(App.Configuration.Max_Tags_On_Screen)
 
@@ -653,7 +655,7 @@ Public Class FrmMain
     ' start the control
     mRFIDCtrl.Start()
 
-    If V3KOK And lblCoreStatus.Text = "GOOD" Then
+    If V3KOK And lblCoreStatus.Text = String.Format(lblCoreStatus.Tag.ToString, "GOOD") Then
       ' set it to accept tags...
       mRFIDCtrl.EnableRead(LLRPControl.CtrlEventId.EnableRead)
     End If
