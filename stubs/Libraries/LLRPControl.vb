@@ -175,10 +175,10 @@ Namespace RenleTro.RFID.EPCglobal.TDS
                 Finally
                     Client.Close()
                 End Try
-                If _IsRunning Then
-                    SetConnected(False)
-                    Thread.Sleep(1000)
-                End If
+                ' At the program's end the runtime stops this thread, which must not connect again.
+                If Not _IsRunning OrElse Environment.HasShutdownStarted Then Exit Do
+                SetConnected(False)
+                Thread.Sleep(1000)
             Loop
             _IsConnected = False
         End Sub
