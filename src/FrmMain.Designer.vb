@@ -133,6 +133,7 @@ Partial Class FrmMain
         Me.dgvTagItems.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
         DataGridViewCellStyle4.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dgvTagItems.RowsDefaultCellStyle = DataGridViewCellStyle4
+        Me.dgvTagItems.RowTemplate.MinimumHeight = 40
         Me.dgvTagItems.ScrollBars = System.Windows.Forms.ScrollBars.Horizontal
         Me.dgvTagItems.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgvTagItems.Size = New System.Drawing.Size(1141, 537)
