@@ -27,24 +27,36 @@ Public Class StationTests
                 End Function, 30)
     End Sub
 
-    <Fact>
-    Public Sub Start_ShowsStationAndSavedCount_AndConnectsReaderAndCore()
+    ''' <summary>
+    ''' Starts a station with the stand-in reader, lets reader and Core connect, runs the test on
+    ''' them and closes the station.
+    ''' </summary>
+    Private Shared Sub WithConnectedStation(test As Action(Of Reader, FrmMain), Optional configure As Action(Of AppConfig) = Nothing)
         Dim port = FreePort()
         Using reader As New Reader(port)
-            Dim station = StartStation(port, Sub(c)
-                                                 c.StationName = "Edge Banding"
-                                                 c.Tags_Read_Count = 7
-                                             End Sub)
-            Assert.Equal("Scanning Station", station.Text)
-            Assert.Equal("Edge Banding", station.lblStationName.Text)
-            Assert.Equal("Tags: 7", station.lblTagCount.Text)
-            Assert.All({station.PictureBox1.Image, station.picMELLELIO.Image, station.btnMenu.Image, station.Icon}, AddressOf Assert.NotNull)
+            Dim station = StartStation(port, configure)
             WaitFor(Function() Connected(station))
-            Dim entries = New EventLog(FrmMain.EVENTLOGGER_LOGNAME).Entries.Cast(Of EventLogEntry)
-            Assert.Contains(entries, Function(e) e.Source = FrmMain.EVENTLOGGER_SOURCE AndAlso e.Message.Contains("Reader has been made"))
-            Assert.Contains("Reader Connection Status Changed True", File.ReadAllText(RenleTro.Logger.FileLogger.LogFile))
+            test(reader, station)
             station.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Start_ShowsStationAndSavedCount_AndConnectsReaderAndCore()
+        WithConnectedStation(
+            Sub(reader, station)
+                Assert.Equal("Scanning Station", station.Text)
+                Assert.Equal("Edge Banding", station.lblStationName.Text)
+                Assert.Equal("Tags: 7", station.lblTagCount.Text)
+                Assert.All({station.PictureBox1.Image, station.picMELLELIO.Image, station.btnMenu.Image, station.Icon}, AddressOf Assert.NotNull)
+                Dim entries = New EventLog(FrmMain.EVENTLOGGER_LOGNAME).Entries.Cast(Of EventLogEntry)
+                Assert.Contains(entries, Function(e) e.Source = FrmMain.EVENTLOGGER_SOURCE AndAlso e.Message.Contains("Reader has been made"))
+                Assert.Contains("Reader Connection Status Changed True", File.ReadAllText(RenleTro.Logger.FileLogger.LogFile))
+            End Sub,
+            Sub(c)
+                c.StationName = "Edge Banding"
+                c.Tags_Read_Count = 7
+            End Sub)
     End Sub
 
     <Fact>
@@ -67,99 +79,88 @@ Public Class StationTests
 
     <Fact>
     Public Sub Scan_ShowsNewTagOnTopWithCoreData_AndSavesTheCount()
-        Dim port = FreePort()
-        Using reader As New Reader(port)
-            Dim station = StartStation(port)
-            WaitFor(Function() Connected(station))
-            reader.Send(Read(Oak101))
-            reader.Send(Read(Cherry102))
-            WaitFor(Function() station.dgvTagItems.Rows.Count = 2)
-            Assert.Equal({"258", "C", "000", "MAT-10002", "CHERRY", "2027-01-15"}, Row(station, 0).Take(6))
-            Assert.NotEmpty(Row(station, 0)(6))
-            Assert.Equal("257", Row(station, 1)(0))
-            Assert.Equal("Tags: 2", station.lblTagCount.Text)
-            Assert.Equal(2, SavedSettings().Tags_Read_Count)
-            station.Close()
-        End Using
+        WithConnectedStation(
+            Sub(reader, station)
+                reader.Send(Read(Oak101))
+                reader.Send(Read(Cherry102))
+                WaitFor(Function() station.dgvTagItems.Rows.Count = 2)
+                Assert.Equal({"258", "C", "000", "MAT-10002", "CHERRY", "2027-01-15"}, Row(station, 0).Take(6))
+                Assert.NotEmpty(Row(station, 0)(6))
+                Assert.Equal("257", Row(station, 1)(0))
+                Assert.Equal("Tags: 2", station.lblTagCount.Text)
+                Assert.Equal(2, SavedSettings().Tags_Read_Count)
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub Scan_CountsAReReadOnlyAfterRescanResetTime()
-        Dim port = FreePort()
-        Using reader As New Reader(port)
-            Dim station = StartStation(port, Sub(c) c.RescanResetTmr = 2)
-            WaitFor(Function() Connected(station))
-            reader.Send(Read(Oak101))
-            reader.Send(Read(Oak101))
-            reader.Send(Read(Cherry102))
-            WaitFor(Function() station.dgvTagItems.Rows.Count = 2)
-            Assert.Equal("Tags: 2", station.lblTagCount.Text)
-            Pump(2500)
-            reader.Send(Read(Oak101))
-            WaitFor(Function() station.lblTagCount.Text = "Tags: 3")
-            Assert.Equal("257", Row(station, 0)(0))
-            station.Close()
-        End Using
+        WithConnectedStation(
+            Sub(reader, station)
+                reader.Send(Read(Oak101))
+                reader.Send(Read(Oak101))
+                reader.Send(Read(Cherry102))
+                WaitFor(Function() station.dgvTagItems.Rows.Count = 2)
+                Assert.Equal("Tags: 2", station.lblTagCount.Text)
+                Pump(2500)
+                reader.Send(Read(Oak101))
+                WaitFor(Function() station.lblTagCount.Text = "Tags: 3")
+                Assert.Equal("257", Row(station, 0)(0))
+            End Sub,
+            Sub(c) c.RescanResetTmr = 2)
     End Sub
 
     <Fact>
     Public Sub Scan_KeepsMaxTagsOnScreen_AndShowsATagWithNoOrder()
-        Dim port = FreePort()
-        Using reader As New Reader(port)
-            Dim station = StartStation(port, Sub(c) c.Max_Tags_On_Screen = 2)
-            WaitFor(Function() Connected(station))
-            reader.Send(Read(Oak101))
-            reader.Send(Read(Cherry102))
-            reader.Send(Read(NoOrder))
-            WaitFor(Function() station.lblTagCount.Text = "Tags: 3")
-            Assert.Equal(2, station.dgvTagItems.Rows.Count)
-            Assert.Equal({"2457", "C", "000", "", "", ""}, Row(station, 0).Take(6))
-            Assert.NotEmpty(Row(station, 0)(6))
-            Assert.Equal("258", Row(station, 1)(0))
-            station.Close()
-        End Using
+        WithConnectedStation(
+            Sub(reader, station)
+                reader.Send(Read(Oak101))
+                reader.Send(Read(Cherry102))
+                reader.Send(Read(NoOrder))
+                WaitFor(Function() station.lblTagCount.Text = "Tags: 3")
+                Assert.Equal(2, station.dgvTagItems.Rows.Count)
+                Assert.Equal({"2457", "C", "000", "", "", ""}, Row(station, 0).Take(6))
+                Assert.NotEmpty(Row(station, 0)(6))
+                Assert.Equal("258", Row(station, 1)(0))
+            End Sub,
+            Sub(c) c.Max_Tags_On_Screen = 2)
     End Sub
 
     <Fact>
     Public Sub Scan_TakesReadsOnlyFromEnabledAntennasThatReachRxSens()
-        Dim port = FreePort()
-        Using reader As New Reader(port)
-            Dim station = StartStation(port, Sub(c)
-                                                 c.Ant1RxSens_dBm = -60
-                                                 c.Ant2Enabled = False
-                                             End Sub)
-            WaitFor(Function() Connected(station))
-            reader.Send(Read(Oak101, 1, -65))
-            reader.Send(Read(Cherry102, 2, -40))
-            reader.Send(Read(Oak103, 1, -55))
-            WaitFor(Function() station.dgvTagItems.Rows.Count = 1)
-            Pump(500)
-            Assert.Equal("Tags: 1", station.lblTagCount.Text)
-            Assert.Equal("259", Row(station, 0)(0))
-            station.Close()
-        End Using
+        WithConnectedStation(
+            Sub(reader, station)
+                reader.Send(Read(Oak101, 1, -65))
+                reader.Send(Read(Cherry102, 2, -40))
+                reader.Send(Read(Oak103, 1, -55))
+                WaitFor(Function() station.dgvTagItems.Rows.Count = 1)
+                Pump(500)
+                Assert.Equal("Tags: 1", station.lblTagCount.Text)
+                Assert.Equal("259", Row(station, 0)(0))
+            End Sub,
+            Sub(c)
+                c.Ant1RxSens_dBm = -60
+                c.Ant2Enabled = False
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub FinishChange_AtAnAssemblyStation_ShowsAWarningThatClosesItself()
-        Dim port = FreePort()
-        Using reader As New Reader(port)
-            Dim station = StartStation(port, Sub(c)
-                                                 c.Ant1UserId = "120"
-                                                 c.Msg_Warning_Interval = 1
-                                             End Sub)
-            Dim warning = Function() Application.OpenForms.OfType(Of FrmMessage).Any(Function(f) f.Visible)
-            WaitFor(Function() Connected(station))
-            reader.Send(Read(Oak101))
-            reader.Send(Read(Oak103))
-            WaitFor(Function() station.lblTagCount.Text = "Tags: 2")
-            Assert.False(warning())
-            reader.Send(Read(Cherry102))
-            WaitFor(warning)
-            Assert.Equal("ASSEMBLY", Row(station, 0)(2))
-            WaitFor(Function() Not warning(), 5)
-            station.Close()
-        End Using
+        Dim warning = Function() Application.OpenForms.OfType(Of FrmMessage).Any(Function(f) f.Visible)
+        WithConnectedStation(
+            Sub(reader, station)
+                reader.Send(Read(Oak101))
+                reader.Send(Read(Oak103))
+                WaitFor(Function() station.lblTagCount.Text = "Tags: 2")
+                Assert.False(warning())
+                reader.Send(Read(Cherry102))
+                WaitFor(warning)
+                Assert.Equal("ASSEMBLY", Row(station, 0)(2))
+                WaitFor(Function() Not warning(), 5)
+            End Sub,
+            Sub(c)
+                c.Ant1UserId = "120"
+                c.Msg_Warning_Interval = 1
+            End Sub)
     End Sub
 
     <Fact>
