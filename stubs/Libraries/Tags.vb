@@ -51,7 +51,7 @@ Namespace MELLELIO.CabineTrack.TagStructure
     ''' A 128-bit EPC decoded into its sequence number and tag type (layout at the top of this file).
     ''' </summary>
     Public Class Tag128
-        Inherits RenleTro.RFID.EPCglobal.TDS.EPCEncoding
+        Inherits EPCEncoding
 
         Public ReadOnly Property SeqId As Long
         Public ReadOnly Property TagType As Char
@@ -74,16 +74,14 @@ Namespace MELLELIO.CabineTrack.TagStructure
 
     Public NotInheritable Class Tag128Factory
 
-        Private Shared ReadOnly Decoder As Func(Of String, RenleTro.RFID.EPCglobal.TDS.EPCEncoding) = AddressOf Tag128.TryConvertTagHexToTag128
+        Private Shared ReadOnly Decoder As Func(Of String, EPCEncoding) = AddressOf Tag128.TryConvertTagHexToTag128
 
         ''' <summary>
         ''' Lets EPCEncoding.FromHex give 128-bit EPCs as Tag128. Registering again changes nothing.
         ''' </summary>
         Public Shared Sub Register()
-            SyncLock RenleTro.RFID.EPCglobal.TDS.EPCEncoding.Decoders
-                With RenleTro.RFID.EPCglobal.TDS.EPCEncoding.Decoders
-                    If Not .Contains(Decoder) Then .Add(Decoder)
-                End With
+            SyncLock EPCEncoding.Decoders
+                If Not EPCEncoding.Decoders.Contains(Decoder) Then EPCEncoding.Decoders.Add(Decoder)
             End SyncLock
         End Sub
 
