@@ -221,6 +221,9 @@ Public Class FrmMain
       ' RFID_Initialize sets it again.
       mReaderCanError = False
 
+      ' shutdown the RFID stuff
+      RFID_DeviceDispose()
+
       ' password validation
       Dim EncryptedValidPassword As String = App.Configuration.InstalledResourceCode
 
@@ -231,9 +234,6 @@ Public Class FrmMain
       If response = False Then
         Return
       End If
-
-      ' shutdown the RFID stuff
-      RFID_DeviceDispose()
 
       ' response is True past the check above, so the first argument is always False.
       Using myOptionsForm As New FrmOptions((response = False), mRFIDCtrl)
@@ -920,7 +920,7 @@ Public Class FrmMain
                             Dim response As ScanObservationResponse = Nothing
 
                             ProcessStep = 2
-                            If (aNonDuplicateNewTag.SeqId And True) Or True Then
+                            If aNonDuplicateNewTag IsNot Nothing Then
 
                                 Dim MyScannedTag As Tag128 = CType(aNonDuplicateNewTag, Tag128)
                                 Dim MyTagType As Char = MyScannedTag.TagType

@@ -110,10 +110,16 @@ Public Class StationTests
     End Sub
 
     <Fact>
-    Public Sub Scan_KeepsMaxTagsOnScreen_AndShowsATagWithNoOrder()
+    Public Sub Scan_KeepsMaxTagsOnScreen_AndShowsATagWithNoOrder_AndPassesOverAnEPCThatIsNoTag128()
+        Dim failed = False
+        WhenShown("Exception Thrown", Sub(box)
+                                          failed = True
+                                          box.Close()
+                                      End Sub)
         WithConnectedStation(
             Sub(reader, station)
                 reader.Send(Read(Oak101))
+                reader.Send(Read("300833B2DDD9014000000001"))
                 reader.Send(Read(Cherry102))
                 reader.Send(Read(NoOrder))
                 WaitFor(Function() station.lblTagCount.Text = "Tags: 3")
@@ -121,8 +127,12 @@ Public Class StationTests
                 Assert.Equal({"2457", "C", "000", "", "", ""}, Row(station, 0).Take(6))
                 Assert.NotEmpty(Row(station, 0)(6))
                 Assert.Equal("258", Row(station, 1)(0))
+                Assert.False(failed)
             End Sub,
-            Sub(c) c.Max_Tags_On_Screen = 2)
+            Sub(c)
+                c.Max_Tags_On_Screen = 2
+                c.MsgToggle = True
+            End Sub)
     End Sub
 
     <Fact>
@@ -243,8 +253,12 @@ Public Class StationTests
     End Sub
 
     <Fact>
-    Public Sub Options_WrongPassword_ShowsInvalidEntry()
-        Dim station = StartStation(FreePort(), AddressOf SetSecret)
+    Public Sub Options_WrongPassword_ShowsInvalidEntry_AndRestartsTheReader()
+        Dim port = FreePort()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port)
+        listener.Start()
+        Dim station = StartStation(port, AddressOf SetSecret)
+        Dim before = listener.AcceptTcpClient()
         Dim invalid = False, options = False
         EnterPassword("wrong")
         WhenShown("Invalid password entry", Sub(box)
@@ -256,6 +270,11 @@ Public Class StationTests
         Pump(300)
         Assert.True(invalid)
         Assert.False(options)
+        listener.AcceptTcpClient()
+        ' The reader control that ran before is shut down, not left running beside the new one.
+        before.ReceiveTimeout = 5000
+        Assert.Equal(0, before.GetStream().Read(New Byte(0) {}, 0, 1))
+        listener.Stop()
         station.Close()
     End Sub
 
