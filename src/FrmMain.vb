@@ -78,13 +78,6 @@ Public Class FrmMain
 
     Protected Overrides Sub OnLoad(e As EventArgs)
 
-    If App.Configuration.VerboseLoggingEnabled Then
-      AppLogger.Add(New FileLogger(LogLevel.Notification))
-    Else
-      AppLogger.Add(New FileLogger(LogLevel.Information))
-    End If
-
-
     MyBase.OnLoad(e)
 
 
@@ -193,6 +186,9 @@ Public Class FrmMain
         ' closes.
         If mRFIDCtrl.IsConnected = False Or mRFIDCtrl.IsRunning = False Then
 
+            RemoveHandler mRFIDCtrl.ConnectionStatusChanged, AddressOf mRFIDCtrl_ConnectionStatusChanged
+            RemoveHandler mRFIDCtrl.StatusChange, AddressOf mRFIDCtrl_StatusChange
+            RemoveHandler mRFIDCtrl.TagsObserved, AddressOf mRFIDCtrl_TagsObserved
             mRFIDCtrl.Shutdown()
             mRFIDCtrl = Nothing
 
