@@ -93,6 +93,18 @@ Public Module Harness
         poll.Start()
     End Sub
 
+    ''' <summary>
+    ''' Closes the window with this title once it shows; the function returned tells whether it has.
+    ''' </summary>
+    Public Function CloseWhenShown(title As String) As Func(Of Boolean)
+        Dim shown = False
+        WhenShown(title, Sub(box)
+                             shown = True
+                             box.Close()
+                         End Sub)
+        Return Function() shown
+    End Function
+
     Public Function Row(station As FrmMain, index As Integer) As String()
         Return station.dgvTagItems.Rows(index).Cells.Cast(Of DataGridViewCell).Select(Function(c) If(c.Value, "").ToString()).ToArray()
     End Function

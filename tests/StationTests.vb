@@ -111,11 +111,7 @@ Public Class StationTests
 
     <Fact>
     Public Sub Scan_KeepsMaxTagsOnScreen_AndShowsATagWithNoOrder_AndPassesOverAnEPCThatIsNoTag128()
-        Dim failed = False
-        WhenShown("Exception Thrown", Sub(box)
-                                          failed = True
-                                          box.Close()
-                                      End Sub)
+        Dim failed = CloseWhenShown("Exception Thrown")
         WithConnectedStation(
             Sub(reader, station)
                 reader.Send(Read(Oak101))
@@ -127,7 +123,7 @@ Public Class StationTests
                 Assert.Equal({"2457", "C", "000", "", "", ""}, Row(station, 0).Take(6))
                 Assert.NotEmpty(Row(station, 0)(6))
                 Assert.Equal("258", Row(station, 1)(0))
-                Assert.False(failed)
+                Assert.False(failed())
             End Sub,
             Sub(c)
                 c.Max_Tags_On_Screen = 2
@@ -216,12 +212,8 @@ Public Class StationTests
     Public Sub Reader_NoAnswer_ShowsTheStartupWarning()
         Dim station = StartStation(FreePort())
         station.tmrReaderStartupExpire.Interval = 300
-        Dim warned = False
-        WhenShown("Reader Status", Sub(box)
-                                       warned = True
-                                       box.Close()
-                                   End Sub)
-        WaitFor(Function() warned)
+        Dim warned = CloseWhenShown("Reader Status")
+        WaitFor(warned)
         Assert.Equal("Reader: BAD", station.lblReaderStatus.Text)
         station.Close()
     End Sub
@@ -259,16 +251,13 @@ Public Class StationTests
         listener.Start()
         Dim station = StartStation(port, AddressOf SetSecret)
         Dim before = listener.AcceptTcpClient()
-        Dim invalid = False, options = False
+        Dim options = False
         EnterPassword("wrong")
-        WhenShown("Invalid password entry", Sub(box)
-                                                invalid = True
-                                                box.Close()
-                                            End Sub)
+        Dim invalid = CloseWhenShown("Invalid password entry")
         WhenShown("Options", Sub(f) options = True)
         station.mnuOptions.PerformClick()
         Pump(300)
-        Assert.True(invalid)
+        Assert.True(invalid())
         Assert.False(options)
         listener.AcceptTcpClient()
         ' The reader control that ran before is shut down, not left running beside the new one.
@@ -336,18 +325,14 @@ Public Class StationTests
 
     <Fact>
     Public Sub AntennaPrompt_WhenNoAntennaHasAUserId()
-        Dim prompted = False
-        WhenShown("Information", Sub(box)
-                                     prompted = True
-                                     box.Close()
-                                 End Sub)
+        Dim prompted = CloseWhenShown("Information")
         Dim station = StartStation(FreePort(), Sub(c)
                                                    c.Ant1UserId = "UNUSED"
                                                    c.Ant2UserId = "UNUSED"
                                                    c.Ant3UserId = "UNUSED"
                                                    c.Ant4UserId = "UNUSED"
                                                End Sub)
-        WaitFor(Function() prompted)
+        WaitFor(prompted)
         station.Close()
     End Sub
 
