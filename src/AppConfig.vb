@@ -81,65 +81,62 @@ Public Class AppConfig
     ''' them as they are.
     ''' </summary>
     Public Sub SetDefaults()
-        If True Then
-            Bounds = WindowDefaultbounds
-            WindowState = WindowDefaultState
-            InstalledResourceCode = InstalledResourceCodeDefault
-            PortalObservationsPurgeDays = PortalObservationsPurgeDaysDefault
-            ObservationLogPurgeDays = ObservationLogPurgeDaysDefault
-            VerboseLoggingEnabled = VerboseLoggingDefault
-            PlantCode = PlantCodeDefault
-            PlantValue = PlantValueDefault
-            LineCode = LineCodeDefault
-            LineValue = LineValueDefault
-            SKUCode = SKUCodeDefault
-            GTINValue = GTINValueDefault
-            CoreEndPointName = CoreEndPointNameDefault
-            StationName = StationNameDefault
-            'product printing'
-            PrinterIPAddress = PrinterIPAddressDefault
-            MessageTimeOut_Seconds = MessageTimeOut_SecondsDefault
-            CurrentDate = New Date(2021, 12, 14)
-            ' Uses the same default address as the label printer, so both start out identical
-            ' until one is set on its own.
-            Impinj_Reader_Address = PrinterIPAddressDefault
-            RFID_ReaderMode = RFID_ReaderMode_Default
-            RFID_SearchMode = RFID_SearchMode_Default
-            RFID_Session = RFID_Session_Default
-            RFID_ROSpecTriggerDuration = RFID_ROSpecTriggerDuration_Default
-            Time_Reset_Count = Time_Reset_Count_Default
-            Tags_Read_Count = 0 ' set to 0'
-            Previous_Time_Interval = Previous_Time_Interval_Default
-            Msg_Warning_Interval = 5 'warnings disapear after 5 seconds'
-            Max_Tags_On_Screen = 10 ' only display 10 tags at a time on the Scan screen'
-            View_Font_Size = "Medium" 'controls display text font size'
-            ' All four antennas get the same power, sensitivity and user id, and all start
-            ' enabled.
-            Ant1TxPower_dBm = AntTxPower_dBm_Default
-            Ant1RxSens_dBm = AntRxSens_dBm_Default
-            Ant1Enabled = True
-            Ant1UserId = "000"
-            Ant2TxPower_dBm = AntTxPower_dBm_Default
-            Ant2RxSens_dBm = AntRxSens_dBm_Default
-            Ant2Enabled = True
-            Ant2UserId = "000"
-            Ant3TxPower_dBm = AntTxPower_dBm_Default
-            Ant3RxSens_dBm = AntRxSens_dBm_Default
-            Ant3Enabled = True
-            Ant3UserId = "000"
-            Ant4TxPower_dBm = AntTxPower_dBm_Default
-            Ant4RxSens_dBm = AntRxSens_dBm_Default
-            Ant4Enabled = True
-            Ant4UserId = "000"
-            TagRemoveFromList = 300 'default 300 seconds'
-            DuplicateTagRead = 300 'default 300 seconds'
-            OverrideProduct = False ' allows override of product identification
-            RFID_ScanTime_Sec = 300 'default 300 seconds = 5 minutes'
-            RescanResetTmr = RescanResetDefault
-            WriteTimeOut_sec = WriteTimeOut_sec_Default
-            MsgToggle = False 'for testing there was a problem with the animation at the end'
-
-        End If
+        Bounds = WindowDefaultbounds
+        WindowState = WindowDefaultState
+        InstalledResourceCode = InstalledResourceCodeDefault
+        PortalObservationsPurgeDays = PortalObservationsPurgeDaysDefault
+        ObservationLogPurgeDays = ObservationLogPurgeDaysDefault
+        VerboseLoggingEnabled = VerboseLoggingDefault
+        PlantCode = PlantCodeDefault
+        PlantValue = PlantValueDefault
+        LineCode = LineCodeDefault
+        LineValue = LineValueDefault
+        SKUCode = SKUCodeDefault
+        GTINValue = GTINValueDefault
+        CoreEndPointName = CoreEndPointNameDefault
+        StationName = StationNameDefault
+        'product printing'
+        PrinterIPAddress = PrinterIPAddressDefault
+        MessageTimeOut_Seconds = MessageTimeOut_SecondsDefault
+        CurrentDate = New Date(2021, 12, 14)
+        ' Uses the same default address as the label printer, so both start out identical
+        ' until one is set on its own.
+        Impinj_Reader_Address = PrinterIPAddressDefault
+        RFID_ReaderMode = RFID_ReaderMode_Default
+        RFID_SearchMode = RFID_SearchMode_Default
+        RFID_Session = RFID_Session_Default
+        RFID_ROSpecTriggerDuration = RFID_ROSpecTriggerDuration_Default
+        Time_Reset_Count = Time_Reset_Count_Default
+        Tags_Read_Count = Tags_Read_Count_Default ' set to 0'
+        Previous_Time_Interval = Previous_Time_Interval_Default
+        Msg_Warning_Interval = Msg_Warning_Interval_Default 'warnings disapear after 5 seconds'
+        Max_Tags_On_Screen = Max_Tags_On_Screen_Default ' only display 10 tags at a time on the Scan screen'
+        View_Font_Size = View_Font_Size_Default 'controls display text font size'
+        ' All four antennas get the same power, sensitivity and user id, and all start
+        ' enabled.
+        Ant1TxPower_dBm = AntTxPower_dBm_Default
+        Ant1RxSens_dBm = AntRxSens_dBm_Default
+        Ant1Enabled = True
+        Ant1UserId = "000"
+        Ant2TxPower_dBm = AntTxPower_dBm_Default
+        Ant2RxSens_dBm = AntRxSens_dBm_Default
+        Ant2Enabled = True
+        Ant2UserId = "000"
+        Ant3TxPower_dBm = AntTxPower_dBm_Default
+        Ant3RxSens_dBm = AntRxSens_dBm_Default
+        Ant3Enabled = True
+        Ant3UserId = "000"
+        Ant4TxPower_dBm = AntTxPower_dBm_Default
+        Ant4RxSens_dBm = AntRxSens_dBm_Default
+        Ant4Enabled = True
+        Ant4UserId = "000"
+        TagRemoveFromList = TagRemoveFromList_Default 'default 300 seconds'
+        DuplicateTagRead = DuplicateTagRead_Default 'default 300 seconds'
+        OverrideProduct = OverrideProduct_Default ' allows override of product identification
+        RFID_ScanTime_Sec = RFID_ScanTime_Sec_Default 'default 300 seconds = 5 minutes'
+        RescanResetTmr = RescanResetDefault
+        WriteTimeOut_sec = WriteTimeOut_sec_Default
+        MsgToggle = MsgToggle_Default 'for testing there was a problem with the animation at the end'
     End Sub
 
     ''' <summary>
