@@ -918,12 +918,9 @@ Public Class FrmMain
                             ProcessStep = 2
                             If aNonDuplicateNewTag IsNot Nothing Then
 
-                                Dim MyScannedTag As Tag128 = CType(aNonDuplicateNewTag, Tag128)
-                                Dim MyTagType As Char = MyScannedTag.TagType
-
                                 ProcessStep = 3
 
-                                Dim newDelta As New RenleTro.CabineTrack.Syritec.Core.Observation(Now(), CType(MyScannedTag, RenleTro.RFID.EPCglobal.TDS.EPCEncoding).GetHexStringFull,
+                                Dim newDelta As New RenleTro.CabineTrack.Syritec.Core.Observation(Now(), aNonDuplicateNewTag.GetHexStringFull,
                                                                                                        "IMPINJ", t.Antenna, RenleTro.CabineTrack.Syritec.Core.Observation.ObservationType.Scan, AntenName, 0, t.RSSI.ToString)
 
                                 ' The grid and the finish-change check see ASSEMBLY or FINISH for
@@ -940,8 +937,8 @@ Public Class FrmMain
                                 ' The newest row goes on top at index 0. Columns 3 to 6 (material,
                                 ' finish, ship date, timestamp) are filled from the core response
                                 ' below.
-                                dgvTagItems.Rows.Insert(0, MyScannedTag.SeqId, _
-                                                            MyScannedTag.TagType, _
+                                dgvTagItems.Rows.Insert(0, aNonDuplicateNewTag.SeqId, _
+                                                            aNonDuplicateNewTag.TagType, _
                                                             AntenName, "")
                                 ' Current_zoom applies only to rows added from now on; rows
                                 ' already on screen keep the size they were created with.
@@ -1209,10 +1206,6 @@ Public Class FrmMain
         AppLogger.LogMsg(LogLevel.Notification, "Core Connection Status Changed", value.ToString)
         ' Holds the last core connection state, which DBx_AuthChanged reads.
         DBx_Auth = value
-
-        Dim Value_A2 As Boolean
-
-        Value_A2 = DBx_Auth
 
       End If
 
