@@ -43,23 +43,23 @@ Public Class FrmMain
 
 
   'Antenna Arrangement for Name
-  Private Ant_Trans3 As New Dictionary(Of String, String)
+  Private Ant_UserIds As New Dictionary(Of String, String)
 
 
   'Core-related Members
   Private DBx As CoreClientControl
-  Private DBx_Auth As Boolean
+  Private DBx_Connected As Boolean
   ''' <summary>
   ''' Set from core authentication; tag reads are ignored while it is False.
   ''' </summary>
-  Dim V3KOK As Boolean
+  Dim CoreAuthenticated As Boolean
   Dim TagCountReset_Completed As Boolean
   ''' <summary>
   ''' Finish and station kind of the last scan that returned a finish, used for the finish-change
   ''' warning.
   ''' </summary>
   Dim material_Finish As String
-  Dim mesg_queue_ANT As String
+  Dim material_Finish_Station As String
 
   'LTT Label Zoomable
   Private Current_zoom As Single
@@ -106,10 +106,10 @@ Public Class FrmMain
 
 
     'Antenna Arrangement for Name
-        Ant_Trans3.Add(ANT_1, App.Configuration.Ant1UserId)
-        Ant_Trans3.Add(ANT_2, App.Configuration.Ant2UserId)
-        Ant_Trans3.Add(ANT_3, App.Configuration.Ant3UserId)
-        Ant_Trans3.Add(ANT_4, App.Configuration.Ant4UserId)
+        Ant_UserIds.Add(ANT_1, App.Configuration.Ant1UserId)
+        Ant_UserIds.Add(ANT_2, App.Configuration.Ant2UserId)
+        Ant_UserIds.Add(ANT_3, App.Configuration.Ant3UserId)
+        Ant_UserIds.Add(ANT_4, App.Configuration.Ant4UserId)
 
         Select Case App.Configuration.View_Font_Size
             Case "Small"
@@ -180,7 +180,7 @@ Public Class FrmMain
 
 #Region "Form Event Handlers"
 
-  Private Sub mnuRestart_Click(sender As Object, e As EventArgs) Handles btnMenu.Click
+  Private Sub btnMenu_Click(sender As Object, e As EventArgs) Handles btnMenu.Click
 
         ' A reader that is down is dropped here, and cmsMenu_Closed builds a new one once the menu
         ' closes.
@@ -209,7 +209,7 @@ Public Class FrmMain
 
   Private Sub mnuOptions_Click(sender As Object, e As EventArgs) Handles mnuOptions.Click
 
-    Dim td As Boolean
+    Dim cancelled As Boolean
     Dim response As Boolean
 
     Try
@@ -225,7 +225,7 @@ Public Class FrmMain
 
       ' The entry is hashed with SHA-256 and compared with the stored InstalledResourceCode. On a
       ' wrong or cancelled entry, CheckPasswordEntry has already called RFID_Initialize.
-      response = CheckPasswordEntry(EncryptedValidPassword, td)
+      response = CheckPasswordEntry(EncryptedValidPassword, cancelled)
 
       If response = False Then
         Return
@@ -289,24 +289,24 @@ Public Class FrmMain
 
             'PORTION TO CHANGE ANTENNA NAME ON MAIN FORM WHEN CHANGED IN OPTION
 
-            If Ant_Trans3(ANT_1) <> App.Configuration.Ant1UserId Then
+            If Ant_UserIds(ANT_1) <> App.Configuration.Ant1UserId Then
 
-                Ant_Trans3(ANT_1) = App.Configuration.Ant1UserId
-
-            End If
-            If Ant_Trans3(ANT_2) <> App.Configuration.Ant2UserId Then
-
-                Ant_Trans3(ANT_2) = App.Configuration.Ant2UserId
+                Ant_UserIds(ANT_1) = App.Configuration.Ant1UserId
 
             End If
-            If Ant_Trans3(ANT_3) <> App.Configuration.Ant3UserId Then
+            If Ant_UserIds(ANT_2) <> App.Configuration.Ant2UserId Then
 
-                Ant_Trans3(ANT_3) = App.Configuration.Ant3UserId
+                Ant_UserIds(ANT_2) = App.Configuration.Ant2UserId
 
             End If
-            If Ant_Trans3(ANT_4) <> App.Configuration.Ant4UserId Then
+            If Ant_UserIds(ANT_3) <> App.Configuration.Ant3UserId Then
 
-                Ant_Trans3(ANT_4) = App.Configuration.Ant4UserId
+                Ant_UserIds(ANT_3) = App.Configuration.Ant3UserId
+
+            End If
+            If Ant_UserIds(ANT_4) <> App.Configuration.Ant4UserId Then
+
+                Ant_UserIds(ANT_4) = App.Configuration.Ant4UserId
 
             End If
 
@@ -651,7 +651,7 @@ Public Class FrmMain
     ' start the control
     mRFIDCtrl.Start()
 
-    If V3KOK And lblCoreStatus.Text = String.Format(lblCoreStatus.Tag.ToString, "GOOD") Then
+    If CoreAuthenticated And lblCoreStatus.Text = String.Format(lblCoreStatus.Tag.ToString, "GOOD") Then
       ' set it to accept tags...
       mRFIDCtrl.EnableRead(LLRPControl.CtrlEventId.EnableRead)
     End If
@@ -867,9 +867,9 @@ Public Class FrmMain
 
 
                 Dim aNonDuplicateNewTag As Tag128 = Nothing
-                ' Reads are ignored until the core has authenticated (V3KOK is set in
+                ' Reads are ignored until the core has authenticated (CoreAuthenticated is set in
                 ' DBx_AuthChanged). Tags seen before that are discarded, not held back.
-                If tags.Count > 0 And V3KOK Then
+                If tags.Count > 0 And CoreAuthenticated Then
 
                     For Each t As LLRPControl.TagActivity In tags
 
@@ -881,13 +881,13 @@ Public Class FrmMain
 
                         Select Case t.Antenna
                             Case 1
-                                AntenName = Ant_Trans3(ANT_1)
+                                AntenName = Ant_UserIds(ANT_1)
                             Case 2
-                                AntenName = Ant_Trans3(ANT_2)
+                                AntenName = Ant_UserIds(ANT_2)
                             Case 3
-                                AntenName = Ant_Trans3(ANT_3)
+                                AntenName = Ant_UserIds(ANT_3)
                             Case 4
-                                AntenName = Ant_Trans3(ANT_4)
+                                AntenName = Ant_UserIds(ANT_4)
                             Case Else
                                 AntenName = "UNUSED"
 
@@ -1012,7 +1012,7 @@ Public Class FrmMain
                                             ' as "", so the first scan never warns. A
                                             ' Msg_Warning_Interval of 0 turns the warning off.
                                             If response.Finish <> material_Finish And material_Finish <> "" And
-                                                ((AntenName = "ASSEMBLY" And mesg_queue_ANT = "ASSEMBLY") Or (AntenName = "FINISH" And mesg_queue_ANT = "FINISH")) Then
+                                                ((AntenName = "ASSEMBLY" And material_Finish_Station = "ASSEMBLY") Or (AntenName = "FINISH" And material_Finish_Station = "FINISH")) Then
 
                                                 If App.Configuration.Msg_Warning_Interval <> 0 Then
 
@@ -1027,7 +1027,7 @@ Public Class FrmMain
                                             ' so the next comparison is against the last scan that
                                             ' had one.
                                             material_Finish = response.Finish
-                                            mesg_queue_ANT = AntenName
+                                            material_Finish_Station = AntenName
 
                                         End If
 
@@ -1158,14 +1158,14 @@ Public Class FrmMain
         End If
         AppLogger.LogMsg(LogLevel.Notification, "Core Authentication Status Changed", value.ErrMsg.ToString)
 
-        If Not DBx_Auth Then
+        If Not DBx_Connected Then
           value.ErrMsg &= " - |alternate| text"
         End If
-        ' V3KOK gates tag processing in mRFIDCtrl_TagsObserved, so a failed authentication stops
-        ' new tags from being shown or counted.
-        V3KOK = Not value.IsError
+        ' CoreAuthenticated gates tag processing in mRFIDCtrl_TagsObserved, so a failed
+        ' authentication stops new tags from being shown or counted.
+        CoreAuthenticated = Not value.IsError
 
-        If V3KOK Then
+        If CoreAuthenticated Then
           lblCoreStatus.Text = String.Format(lblCoreStatus.Tag.ToString, "GOOD")
           lblCoreStatus.BackColor = Color.LimeGreen
           lblCoreStatus.ForeColor = Color.Black
@@ -1205,7 +1205,7 @@ Public Class FrmMain
       Else
         AppLogger.LogMsg(LogLevel.Notification, "Core Connection Status Changed", value.ToString)
         ' Holds the last core connection state, which DBx_AuthChanged reads.
-        DBx_Auth = value
+        DBx_Connected = value
 
       End If
 
