@@ -920,7 +920,7 @@ Public Class FrmMain
 
                                 ProcessStep = 3
 
-                                Dim newDelta As New RenleTro.CabineTrack.Syritec.Core.Observation(Now(), aNonDuplicateNewTag.GetHexStringFull,
+                                Dim newObservation As New RenleTro.CabineTrack.Syritec.Core.Observation(Now(), aNonDuplicateNewTag.GetHexStringFull,
                                                                                                        "IMPINJ", t.Antenna, RenleTro.CabineTrack.Syritec.Core.Observation.ObservationType.Scan, AntenName, 0, t.RSSI.ToString)
 
                                 ' The grid and the finish-change check see ASSEMBLY or FINISH for
@@ -981,7 +981,7 @@ Public Class FrmMain
                                 ' The row, counter and saved count are updated before the core is
                                 ' asked. A failed or throwing call still leaves the tag counted,
                                 ' with only columns 0 to 2 filled.
-                                Tag_Avail = DBx.LogScanObservation(newDelta, response)
+                                Tag_Avail = DBx.LogScanObservation(newObservation, response)
 
                                 If Tag_Avail AndAlso response IsNot Nothing Then
 
